@@ -2,10 +2,12 @@ Public Class Form1
 
     Dim stopIt As Boolean = False
     Dim linesCount As Integer = 0
+    Dim bytesCount As Integer = 0
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
             stopIt = False
             linesCount = 0
+            bytesCount = 0
 
             If OpenFileDialog1.ShowDialog <> Windows.Forms.DialogResult.OK Then
                 Exit Sub
@@ -45,7 +47,8 @@ Public Class Form1
                         ' Append mode means a rerun on the same source adds to any existing .bin
                         ' rather than replacing it.
                         AppendByteToDisk(Path & ".bin", bytesArray)
-                        StatusTextbox.Text = "Lines Read From original File: " & linesCount & ", bytes saved in binary file: " & (linesCount * 16)
+                        bytesCount += bytesArray.Length
+                        StatusTextbox.Text = "Lines Read From original File: " & linesCount & ", bytes saved in binary file: " & bytesCount
                         ' The loop runs on the UI thread, so this lets the STOP click and the
                         ' status update be processed; without it stopIt never changes during a
                         ' run.
