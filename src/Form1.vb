@@ -44,8 +44,7 @@ Public Class Form1
                                 Exit Sub
                             End If
                         Next
-                        ' Append mode means a rerun on the same source adds to any existing .bin
-                        ' rather than replacing it.
+                        ' The run's first line replaces any existing .bin; the rest are appended.
                         AppendByteToDisk(Path & ".bin", bytesArray)
                         bytesCount += bytesArray.Length
                         StatusTextbox.Text = "Lines Read From original File: " & linesCount & ", bytes saved in binary file: " & bytesCount
@@ -73,7 +72,7 @@ Public Class Form1
     End Sub
 
     Private Sub AppendByteToDisk(ByVal FilepathToAppendTo As String, ByRef Content() As Byte)
-        Dim output As New IO.FileStream(FilepathToAppendTo, IO.FileMode.Append, IO.FileAccess.Write, IO.FileShare.ReadWrite)
+        Dim output As New IO.FileStream(FilepathToAppendTo, If(bytesCount = 0, IO.FileMode.Create, IO.FileMode.Append), IO.FileAccess.Write, IO.FileShare.ReadWrite)
         output.Write(Content, 0, Content.Length)
         output.Close()
     End Sub

@@ -61,7 +61,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub ConvertWritesSixteenBytesPerFullLineAndRerunAppends()
+    Public Sub ConvertWritesSixteenBytesPerFullLineAndRerunReplaces()
         Dim path = Dump(Line(0, Tokens(0, 16)), Line(&H10, "AA", "BB"), Line(&H20, Tokens(&H20, 17)))
         Dim expected = Tokens(0, 16).Concat(Tokens(&H20, 16)).Select(Function(t) System.Convert.ToByte(t, 16)).ToArray()
         Using form As New Form1
@@ -71,7 +71,7 @@ Public Class Form1Tests
             Assert.Equal("Process Completed! " & Status(32, 3), form.StatusTextbox.Text)
             Assert.Equal({"Errors Log:", ""}, form.ErrorLog.Lines)
             Convert(form, path)
-            Assert.Equal(expected.Concat(expected), IO.File.ReadAllBytes(path & ".bin"))
+            Assert.Equal(expected, IO.File.ReadAllBytes(path & ".bin"))
             Assert.Equal("Process Completed! " & Status(32, 3), form.StatusTextbox.Text)
         End Using
     End Sub
