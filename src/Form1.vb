@@ -5,6 +5,8 @@ Public Class Form1
     Dim bytesCount As Integer = 0
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Try
+            ' Application.DoEvents in the loop would otherwise let a second click start a nested run.
+            Button1.Enabled = False
             stopIt = False
             linesCount = 0
             bytesCount = 0
@@ -68,6 +70,8 @@ Public Class Form1
         Catch ex As Exception
             ErrorLog.Text &= "Error on line " & linesCount & ": " & ex.Message & ControlChars.NewLine
             StatusTextbox.Text = "Process aborted due to errors! " & StatusTextbox.Text
+        Finally
+            Button1.Enabled = True
         End Try
     End Sub
 
